@@ -1,0 +1,287 @@
+Imports System.Management
+Imports System.Xml.Serialization
+
+Namespace SwitchNetConfig
+    ''' <summary>
+    ''' Profiles is an untyped ArrayList, so XmlSerializer must be told its element type here to
+    ''' write and read Profile items.
+    ''' </summary>
+    <XmlInclude(GetType(Profile))> _
+    Public Class ConfigWrapper
+        <XmlArray("Profiles")> _
+        Public Profiles As ArrayList
+        ''' <summary>
+        ''' XmlSerializer needs this parameterless constructor. Profiles stays Nothing until it is
+        ''' assigned or deserialized.
+        ''' </summary>
+        Public Sub New()
+
+        End Sub
+    End Class
+    ''' <summary>
+    ''' a profile include multi networkcard profiles
+    ''' each ncprofile corresponds to a card ipaddress
+    ''' when changing profile
+    ''' changing all cards to the NICProfile status
+    ''' </summary>
+    <XmlInclude(GetType(NICProfile))> _
+    Public Class Profile
+
+        Public Name As String = String.Empty
+        <XmlArray("NICProfiles")> _
+        Public NICProfiles As New ArrayList
+        Public Sub New()
+
+        End Sub
+        Public Sub New(ByVal ProfileName As String)
+            Name = ProfileName
+        End Sub
+    End Class
+    ''' <summary>
+    ''' a nicProfile stands for a network card's ipaddress
+    ''' including both fixed ip and dhcp
+    ''' </summary>
+    Public Class NICProfile
+        Public Name As String = String.Empty
+        Public IP As String = String.Empty
+        Public Subnet As String = String.Empty
+        Public Gateway As String = String.Empty
+        Public DNS1 As String = String.Empty
+        Public DNS2 As String = String.Empty
+        Public UseDHCP As Boolean = False
+        Public Sub New()
+
+        End Sub
+        Public Sub New(ByVal ProfileName As String)
+            Name = ProfileName
+        End Sub
+    End Class
+    Public Class WMIHelper
+
+        Public Shared Function GetDHCPEnabled(ByVal nicName As String) As Object
+            Try
+                Dim mc As ManagementClass = New ManagementClass("Win32_NetworkAdapterConfiguration")
+                Dim moc As ManagementObjectCollection = mc.GetInstances()
+                For Each mo As ManagementObject In moc
+                    Try
+                        ' Adapters are matched by Caption among IP-enabled configurations, the
+                        ' same rule every lookup here uses. Errors on one instance are swallowed
+                        ' so the loop moves on to the next adapter.
+                        If (CBool(mo("IPEnabled")) AndAlso mo("Caption").Equals(nicName)) Then
+                            Return CBool(mo("DHCPEnabled"))
+                        End If
+                    Catch ex As Exception
+                    End Try
+                Next
+            Catch ex As Exception
+            End Try
+            ' False is returned both when no adapter matches and when WMI fails, so it cannot be
+            ' told apart from a fixed-address adapter.
+            Return False
+        End Function
+        Public Shared Sub SetDHCP(ByVal nicName As String)
+            Try
+                Dim mc As ManagementClass = New ManagementClass("Win32_NetworkAdapterConfiguration")
+                Dim moc As ManagementObjectCollection = mc.GetInstances()
+                ' There is no Return after a match, so every IP-enabled adapter with this caption
+                ' is switched.
+                For Each mo As ManagementObject In moc
+                    Try
+                        If (CBool(mo("IPEnabled")) AndAlso mo("Caption").Equals(nicName)) Then
+                            Dim newWINS As ManagementBaseObject
+                            Dim enableDHCP As ManagementBaseObject
+                            Dim setIP As ManagementBaseObject
+                            newWINS = mo.GetMethodParameters("SetDNSServerSearchOrder")
+                            ' A Nothing search order clears any fixed DNS servers. EnableDHCP runs
+                            ' first and the DNS call second; both results are ignored.
+                            newWINS("DNSServerSearchOrder") = Nothing
+                            enableDHCP = mo.InvokeMethod("EnableDHCP", Nothing, Nothing)
+                            setIP = mo.InvokeMethod("SetDNSServerSearchOrder", newWINS, Nothing)
+                        End If
+                    Catch ex As Exception
+                    End Try
+                Next
+            Catch ex As Exception
+            End Try
+        End Sub
+        Public Shared Sub SetIP(ByVal nicName As String, ByVal IpAddresses As String, _
+                                ByVal SubnetMask As String, ByVal Gateway As String, _
+                                ByVal DnsSearchOrder() As String)
+            Try
+                Dim mc As ManagementClass = New ManagementClass("Win32_NetworkAdapterConfiguration")
+                Dim moc As ManagementObjectCollection = mc.GetInstances
+                For Each mo As ManagementObject In moc
+                    Try
+                        If CBool(mo.Item("IPEnabled")) AndAlso mo("Caption").Equals(nicName) Then
+                            Dim setSubnets As ManagementBaseObject
+                            Dim setGateWays As ManagementBaseObject
+                            Dim setipaddress As ManagementBaseObject
+                            Dim setIP As ManagementBaseObject
+                            Dim setGateWay As ManagementBaseObject
+                            Dim setDNS As ManagementBaseObject
+                            setIP = mo.GetMethodParameters("EnableStatic")
+                            setGateWays = mo.GetMethodParameters("SetGateways")
+                            setSubnets = mo.GetMethodParameters("SetDNSServerSearchOrder")
+                            setGateWays("DefaultIPGateway") = New String() {Gateway}
+                            setGateWays("GatewayCostMetric") = New Integer() {1}
+                            ' Several addresses may be given comma-separated, but only one mask,
+                            ' one gateway and gateway metric 1 are sent.
+                            setIP("IPAddress") = IpAddresses.Split(",")
+                            setIP("SubnetMask") = New String() {SubnetMask}
+                            If DnsSearchOrder(0) = "" Then
+                                If DnsSearchOrder(1) <> "" Then
+                                    setSubnets("DNSServerSearchOrder") = DnsSearchOrder(1).Split(",")
+                                End If
+                            ElseIf DnsSearchOrder(1) = "" Then
+                                If DnsSearchOrder(0) <> "" Then
+                                    setSubnets("DNSServerSearchOrder") = DnsSearchOrder(0).Split(",")
+                                End If
+                            Else
+                                setSubnets("DNSServerSearchOrder") = DnsSearchOrder
+                            End If
+                            ' The order is address and mask, then gateway, then DNS. An exception
+                            ' at any step skips the remaining steps for this adapter, so a change
+                            ' can be left half-applied. The WMI return codes are never checked.
+                            setDNS = mo.InvokeMethod("EnableStatic", setIP, Nothing)
+                            setGateWay = mo.InvokeMethod("SetGateways", setGateWays, Nothing)
+                            setipaddress = mo.InvokeMethod("SetDNSServerSearchOrder", setSubnets, Nothing)
+                            Return
+                        End If
+                    Catch ex As Exception
+                    End Try
+                Next
+            Catch ex As Exception
+            End Try
+        End Sub
+        Public Shared Sub GetIP( _
+            ByVal nicName As String, _
+            ByRef ipAdresses() As String, _
+            ByRef subnets() As String, _
+            ByRef gateways() As String, ByRef dnses() As String)
+            ' All outputs start as Nothing, so they stay Nothing when no adapter matches or WMI
+            ' fails.
+            ipAdresses = Nothing
+            subnets = Nothing
+            gateways = Nothing
+            dnses = Nothing
+            Try
+                Dim mc As ManagementClass = New ManagementClass("Win32_NetworkAdapterConfiguration")
+                Dim moc As ManagementObjectCollection = mc.GetInstances
+                For Each mo As ManagementObject In moc
+                    Try
+                        If CBool(mo.Item("IPEnabled")) AndAlso _
+                            mo("Caption").Equals(nicName) Then
+                            ipAdresses = mo("IPAddress")
+                            subnets = mo("IPSubnet")
+                            gateways = mo("DefaultIPGateway")
+                            dnses = mo("DNSServerSearchOrder")
+                            Return
+                        End If
+                    Catch ex As Exception
+                    End Try
+                Next
+            Catch ex As Exception
+            End Try
+        End Sub
+        ''' <summary>
+        ''' Convert a network connection's status code to text
+        ''' </summary>
+        Private Shared Function Convert_NetconnectionStatus_To_Text(ByVal c As Int16) As String
+            Dim result As String = ""
+            ' Only codes 0 to 12 have text. Any other code gives an empty string.
+            Select Case c
+                Case 0
+                    result = ("未连接")
+                Case 1
+                    result = ("正在连接")
+                Case 2
+                    result = ("已连接")
+                Case 3
+                    result = ("正在断开")
+                Case 4
+                    result = ("硬件丢失")
+                Case 5
+                    result = ("硬件中止")
+                Case 6
+                    result = ("无效凭据")
+                Case 7
+                    result = ("验证过程超时")
+                Case 8
+                    result = ("无效地址")
+                Case 9
+                    result = ("正在刷新地址")
+                Case 10
+                    result = ("已获得验证")
+                Case 11
+                    result = ("介质断开")
+                Case 12
+                    result = ("未经验证")
+            End Select
+            Return result
+        End Function
+        ''' <summary>
+        ''' Get a network connection's connection status
+        ''' </summary>
+        Public Shared Function GetNICConnectionStatus(ByVal NICCaption As String) As String
+            Try
+                ' Status is read from Win32_NetworkAdapter, not the configuration class. There is
+                ' no per-item Try, so any failure ends the search and returns an empty string.
+                Dim mc As ManagementClass = New ManagementClass("Win32_NetworkAdapter")
+                Dim moc As ManagementObjectCollection = mc.GetInstances
+                For Each mo As ManagementObject In moc
+                    If mo("Caption").ToString = NICCaption Then
+                        Return Convert_NetconnectionStatus_To_Text(CShort(mo("NetconnectionStatus")))
+                    End If
+                Next
+            Catch ex As Exception
+            End Try
+            Return ""
+        End Function
+
+        ''' <summary>
+        ''' Get all network card names
+        ''' </summary>
+        Public Shared Function GetNICNames() As ArrayList
+            ' An empty list means no IP-enabled adapters. Nothing means enumeration failed. The
+            ' captions returned are the names the other methods accept.
+            Try
+                Dim result As New ArrayList
+                Dim mc As New ManagementClass("Win32_NetworkAdapterConfiguration")
+                Dim moc As ManagementObjectCollection = mc.GetInstances
+                For Each mo As ManagementObject In moc
+                    Try
+                        If CBool(mo.Item("IPEnabled")) Then
+                            result.Add(mo("Caption"))
+                        End If
+                    Catch ex As Exception
+                    End Try
+                Next
+                Return result
+            Catch ex As Exception
+            End Try
+            Return Nothing
+        End Function
+
+        ''' <summary>
+        ''' Returns an empty string when no adapter has this caption or the lookup fails.
+        ''' </summary>
+        Public Shared Function GetNetConnectionID(ByVal NicCpation As String) As String
+
+            Try
+                Dim mc As ManagementClass = New ManagementClass("Win32_NetworkAdapter")
+                Dim moc As ManagementObjectCollection = mc.GetInstances
+                For Each mo As ManagementObject In moc
+                    Try
+                        If mo("Caption").Equals(NicCpation) Then
+                            Return mo("NetconnectionID").ToString
+                        End If
+                    Catch ex As Exception
+                    End Try
+                Next
+            Catch ex As Exception
+            End Try
+            Return ""
+        End Function
+
+    End Class
+End Namespace
