@@ -10,8 +10,9 @@ Module Main
         If comArg.Length = 0 Then
             Dim newfrm = New frmMain
             newfrm.Show()
-        ElseIf comArg(0).ToLower() = "-hide" Then
+        ElseIf comArg(0).ToLower() = "-hide" OrElse comArg(0) = W10MPCL.PublicEnum.EnumBootArg.StartByTask.ToString() Then
             blnComArg = True
+            blnStartByTask = comArg(0) = W10MPCL.PublicEnum.EnumBootArg.StartByTask.ToString()
             Dim newfrm = New frmMain With {
                 .WindowState = FormWindowState.Minimized,
                 .ShowInTaskbar = False}

@@ -11,7 +11,7 @@ Module Module_Other
         Get
             ' Read from the scheduler on every call rather than stored, so the checkbox shows the
             ' task's current state.
-            Return W10MPCL.TaskScheduler.TaskExist(Application.ExecutablePath, "", My.Application.Info.CompanyName)
+            Return W10MPCL.TaskScheduler.TaskExist(Application.ExecutablePath, PublicEnum.EnumBootArg.StartByTask.ToString(), My.Application.Info.CompanyName)
         End Get
         Set(ByVal Value As Boolean)
             If Value = True Then
