@@ -106,7 +106,7 @@ Public Class MultiLanguage
 
     ''' <summary>Sets the control's text to entry id of the current language in Languages.txt beside this library.</summary>
     Public Shared Sub ComponentUpdateLangText(ByVal ctl As Control, ByVal id As Integer)
-        Dim lines = File.ReadAllLines(Path.Combine(Path.GetDirectoryName(GetType(MultiLanguage).Assembly.Location), "Languages.txt"))
+        Dim lines = File.ReadAllLines(Path.Combine(Path.GetDirectoryName(New Uri(GetType(MultiLanguage).Assembly.CodeBase).LocalPath), "Languages.txt"))
         Dim column = Array.IndexOf(lines(0).Split(ControlChars.Tab), CurrentLanguage)
         ctl.Text = lines.Select(Function(line) line.Split(ControlChars.Tab)).First(Function(entry) entry(0) = id.ToString())(column)
     End Sub
