@@ -104,11 +104,12 @@ Public Class MultiLanguage
         End Get
     End Property
 
-    ''' <summary>Sets the control's text to entry id of the current language in Languages.txt beside this library.</summary>
+    ''' <summary>The numbered entries of Languages.txt beside this library: an id, then a text a language.</summary>
+    Private Shared ReadOnly Entries As String()() = File.ReadAllLines(Path.Combine(Path.GetDirectoryName(New Uri(GetType(MultiLanguage).Assembly.CodeBase).LocalPath), "Languages.txt")).Select(Function(line) line.Split(ControlChars.Tab)).ToArray()
+
+    ''' <summary>Sets the control's text to entry id of the current language.</summary>
     Public Shared Sub ComponentUpdateLangText(ByVal ctl As Control, ByVal id As Integer)
-        Dim lines = File.ReadAllLines(Path.Combine(Path.GetDirectoryName(New Uri(GetType(MultiLanguage).Assembly.CodeBase).LocalPath), "Languages.txt"))
-        Dim column = Array.IndexOf(lines(0).Split(ControlChars.Tab), CurrentLanguage)
-        ctl.Text = lines.Select(Function(line) line.Split(ControlChars.Tab)).First(Function(entry) entry(0) = id.ToString())(column)
+        ctl.Text = Entries.First(Function(entry) entry(0) = id.ToString())(Array.IndexOf(Entries(0), CurrentLanguage))
     End Sub
 End Class
 
