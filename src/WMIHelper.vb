@@ -23,7 +23,9 @@ Public Class WMIHelper
 
     End Function
 
-    Public Shared Sub SetDHCP(ByVal nicName As String)
+    Public Shared Function SetDHCP(ByVal nicName As String) As Boolean
+        ' True once every matching adapter took both calls; a failure code or an exception gives False.
+        Dim switched As Boolean = False
         Try
             Dim objMC As ManagementClass = New ManagementClass("Win32_NetworkAdapterConfiguration")
             Dim objMOC As ManagementObjectCollection = objMC.GetInstances()
@@ -33,16 +35,18 @@ Public Class WMIHelper
                     ' A Nothing search order clears the fixed name servers, so they can come from
                     ' the automatic configuration instead.
                     objMP("DNSServerSearchOrder") = Nothing
-                    objMO.InvokeMethod("EnableDHCP", Nothing, Nothing)
-                    objMO.InvokeMethod("SetDNSServerSearchOrder", objMP, Nothing)
+                    If CUInt(objMO.InvokeMethod("EnableDHCP", Nothing, Nothing)("ReturnValue")) > 1 Then Return False
+                    If CUInt(objMO.InvokeMethod("SetDNSServerSearchOrder", objMP, Nothing)("ReturnValue")) > 1 Then Return False
+                    switched = True
                 End If
             Next
         Catch ex As Exception
-
+            Return False
         End Try
-    End Sub
+        Return switched
+    End Function
 
-    Public Shared Sub SetIP(ByVal nicName As String, ByVal IpAddresses As String, ByVal SubnetMask As String, ByVal Gateway As String, ByVal DnsSearchOrder As String())
+    Public Shared Function SetIP(ByVal nicName As String, ByVal IpAddresses As String, ByVal SubnetMask As String, ByVal Gateway As String, ByVal DnsSearchOrder As String()) As Boolean
         Try
             Dim objMC As ManagementClass = New ManagementClass("Win32_NetworkAdapterConfiguration")
             Dim objMOC As ManagementObjectCollection = objMC.GetInstances()
@@ -79,22 +83,24 @@ Public Class WMIHelper
 
                     End If
 
-                    ' The three calls run in this order. An exception after EnableStatic skips the
-                    ' remaining calls, which leaves the new address applied with the old gateway
-                    ' or name servers.
-                    objMO.InvokeMethod("EnableStatic", objMPIP, Nothing)
-                    objMO.InvokeMethod("SetGateways", objMPGateway, Nothing)
-                    objMO.InvokeMethod("SetDNSServerSearchOrder", objMPDNS, Nothing)
+                    ' The three calls run in this order. A failure code (above 1, the reboot-required
+                    ' success) or an exception skips the remaining calls and gives False; the calls
+                    ' before it stay applied.
+                    If CUInt(objMO.InvokeMethod("EnableStatic", objMPIP, Nothing)("ReturnValue")) > 1 Then Return False
+                    If CUInt(objMO.InvokeMethod("SetGateways", objMPGateway, Nothing)("ReturnValue")) > 1 Then Return False
+                    If CUInt(objMO.InvokeMethod("SetDNSServerSearchOrder", objMPDNS, Nothing)("ReturnValue")) > 1 Then Return False
                     ' Only the first adapter with a matching caption is changed. SetDHCP has no
                     ' such exit and switches every matching adapter.
-                    Exit For
+                    Return True
                 End If
 
             Next
         Catch ex As Exception
 
         End Try
-    End Sub
+        ' No matching adapter, or an exception.
+        Return False
+    End Function
 
 
     Public Shared Sub GetIP(ByVal nicName As String, ByRef ipAdresses As String(), ByRef subnets As String(), ByRef gateways As String(), ByRef dnses As String())

@@ -121,17 +121,20 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Every adapter of the chosen profile is switched, then the shown settings are read again.
+    ''' Every adapter of the chosen profile is switched, each that fails is named in a message, then the
+    ''' shown settings are read again.
     ''' </summary>
     Private Sub btnXSwitch_Click(sender As Object, e As EventArgs) Handles btnXSwitch.Click
         Dim profile = ChosenProfile()
         If profile Is Nothing Then Return
         For Each nic As NICProfile In profile.NICProfiles
+            Dim switched As Boolean
             If nic.useDHCP Then
-                WMIHelper.SetDHCP(nic.name)
+                switched = WMIHelper.SetDHCP(nic.name)
             Else
-                WMIHelper.SetIP(nic.name, nic.ip, nic.subnet, nic.gateway, {nic.dns1, nic.dns2})
+                switched = WMIHelper.SetIP(nic.name, nic.ip, nic.subnet, nic.gateway, {nic.dns1, nic.dns2})
             End If
+            If Not switched Then MessageBox.Show(Me, "Switching " & nic.name & " failed.", appTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Next
         ShowNIC()
     End Sub

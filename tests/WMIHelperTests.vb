@@ -13,7 +13,7 @@ Public Class WMIHelperTests
     <Fact>
     Public Sub SetIPAndSetDHCPAreReadBack()
         Dim ipAdresses As String() = Nothing, subnets As String() = Nothing, gateways As String() = Nothing, dnses As String() = Nothing
-        WMIHelper.SetIP("Intel Ethernet", "10.0.0.2,10.0.0.3", "255.0.0.0", "10.0.0.1", {"10.0.0.53", "8.8.8.8"})
+        Assert.True(WMIHelper.SetIP("Intel Ethernet", "10.0.0.2,10.0.0.3", "255.0.0.0", "10.0.0.1", {"10.0.0.53", "8.8.8.8"}))
         WMIHelper.GetIP("Intel Ethernet", ipAdresses, subnets, gateways, dnses)
         Assert.Equal({"10.0.0.2", "10.0.0.3"}, ipAdresses)
         Assert.Equal({"255.0.0.0"}, subnets)
@@ -25,9 +25,20 @@ Public Class WMIHelperTests
         WMIHelper.GetIP("Intel Ethernet", ipAdresses, subnets, gateways, dnses)
         Assert.Equal({"8.8.4.4"}, dnses)
 
-        WMIHelper.SetDHCP("Intel Ethernet")
+        Assert.True(WMIHelper.SetDHCP("Intel Ethernet"))
         Assert.True(WMIHelper.GetDHCPEnabled("Intel Ethernet"))
         WMIHelper.GetIP("Intel Ethernet", ipAdresses, subnets, gateways, dnses)
         Assert.Null(dnses)
+    End Sub
+
+    <Fact>
+    Public Sub FailedSwitchIsReported()
+        Dim ipAdresses As String() = Nothing, subnets As String() = Nothing, gateways As String() = Nothing, dnses As String() = Nothing
+        Assert.False(WMIHelper.SetIP("Intel Ethernet", "10.0.0.2", "255.0.0.300", "10.0.0.1", {"", ""}))
+        WMIHelper.GetIP("Intel Ethernet", ipAdresses, subnets, gateways, dnses)
+        Assert.Equal({"192.168.1.10"}, ipAdresses)
+        Assert.False(SwitchNetConfig.WMIHelper.SetIP("Intel Ethernet", "10.0.0.2", "255.0.0.0", "10.0.0.300", {"", ""}))
+        Assert.False(WMIHelper.SetDHCP("Unknown"))
+        Assert.False(SwitchNetConfig.WMIHelper.SetDHCP("Unknown"))
     End Sub
 End Class

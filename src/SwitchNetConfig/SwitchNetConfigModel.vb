@@ -79,7 +79,8 @@ Namespace SwitchNetConfig
             ' told apart from a fixed-address adapter.
             Return False
         End Function
-        Public Shared Sub SetDHCP(ByVal nicName As String)
+        Public Shared Function SetDHCP(ByVal nicName As String) As Boolean
+            Dim switched As Boolean = False
             Try
                 Dim mc As ManagementClass = New ManagementClass("Win32_NetworkAdapterConfiguration")
                 Dim moc As ManagementObjectCollection = mc.GetInstances()
@@ -93,20 +94,26 @@ Namespace SwitchNetConfig
                             Dim setIP As ManagementBaseObject
                             newWINS = mo.GetMethodParameters("SetDNSServerSearchOrder")
                             ' A Nothing search order clears any fixed DNS servers. EnableDHCP runs
-                            ' first and the DNS call second; both results are ignored.
+                            ' first and the DNS call second; a failure code (above 1) from either
+                            ' gives False, and so does no switched adapter.
                             newWINS("DNSServerSearchOrder") = Nothing
                             enableDHCP = mo.InvokeMethod("EnableDHCP", Nothing, Nothing)
+                            If CUInt(enableDHCP("ReturnValue")) > 1 Then Return False
                             setIP = mo.InvokeMethod("SetDNSServerSearchOrder", newWINS, Nothing)
+                            If CUInt(setIP("ReturnValue")) > 1 Then Return False
+                            switched = True
                         End If
                     Catch ex As Exception
                     End Try
                 Next
             Catch ex As Exception
+                Return False
             End Try
-        End Sub
-        Public Shared Sub SetIP(ByVal nicName As String, ByVal IpAddresses As String, _
+            Return switched
+        End Function
+        Public Shared Function SetIP(ByVal nicName As String, ByVal IpAddresses As String, _
                                 ByVal SubnetMask As String, ByVal Gateway As String, _
-                                ByVal DnsSearchOrder() As String)
+                                ByVal DnsSearchOrder() As String) As Boolean
             Try
                 Dim mc As ManagementClass = New ManagementClass("Win32_NetworkAdapterConfiguration")
                 Dim moc As ManagementObjectCollection = mc.GetInstances
@@ -116,18 +123,18 @@ Namespace SwitchNetConfig
                             Dim setSubnets As ManagementBaseObject
                             Dim setGateWays As ManagementBaseObject
                             Dim setipaddress As ManagementBaseObject
-                            Dim setIP As ManagementBaseObject
+                            Dim enableStatic As ManagementBaseObject
                             Dim setGateWay As ManagementBaseObject
                             Dim setDNS As ManagementBaseObject
-                            setIP = mo.GetMethodParameters("EnableStatic")
+                            enableStatic = mo.GetMethodParameters("EnableStatic")
                             setGateWays = mo.GetMethodParameters("SetGateways")
                             setSubnets = mo.GetMethodParameters("SetDNSServerSearchOrder")
                             setGateWays("DefaultIPGateway") = New String() {Gateway}
                             setGateWays("GatewayCostMetric") = New Integer() {1}
                             ' Several addresses may be given comma-separated, but only one mask,
                             ' one gateway and gateway metric 1 are sent.
-                            setIP("IPAddress") = IpAddresses.Split(",")
-                            setIP("SubnetMask") = New String() {SubnetMask}
+                            enableStatic("IPAddress") = IpAddresses.Split(",")
+                            enableStatic("SubnetMask") = New String() {SubnetMask}
                             If DnsSearchOrder(0) = "" Then
                                 If DnsSearchOrder(1) <> "" Then
                                     setSubnets("DNSServerSearchOrder") = DnsSearchOrder(1).Split(",")
@@ -139,20 +146,24 @@ Namespace SwitchNetConfig
                             Else
                                 setSubnets("DNSServerSearchOrder") = DnsSearchOrder
                             End If
-                            ' The order is address and mask, then gateway, then DNS. An exception
-                            ' at any step skips the remaining steps for this adapter, so a change
-                            ' can be left half-applied. The WMI return codes are never checked.
-                            setDNS = mo.InvokeMethod("EnableStatic", setIP, Nothing)
+                            ' The order is address and mask, then gateway, then DNS. A failure code
+                            ' (above 1) or an exception at any step skips the remaining steps and
+                            ' gives False; the steps before it stay applied.
+                            setDNS = mo.InvokeMethod("EnableStatic", enableStatic, Nothing)
+                            If CUInt(setDNS("ReturnValue")) > 1 Then Return False
                             setGateWay = mo.InvokeMethod("SetGateways", setGateWays, Nothing)
+                            If CUInt(setGateWay("ReturnValue")) > 1 Then Return False
                             setipaddress = mo.InvokeMethod("SetDNSServerSearchOrder", setSubnets, Nothing)
-                            Return
+                            If CUInt(setipaddress("ReturnValue")) > 1 Then Return False
+                            Return True
                         End If
                     Catch ex As Exception
                     End Try
                 Next
             Catch ex As Exception
             End Try
-        End Sub
+            Return False
+        End Function
         Public Shared Sub GetIP( _
             ByVal nicName As String, _
             ByRef ipAdresses() As String, _

@@ -43,6 +43,9 @@ Public Class ManagementObject
     End Function
 
     Public Function InvokeMethod(ByVal methodName As String, ByVal inParams As ManagementBaseObject, ByVal options As Object) As ManagementBaseObject
+        Dim outParams As New ManagementBaseObject()
+        outParams("ReturnValue") = ReturnValue(inParams)
+        If CUInt(outParams("ReturnValue")) <> 0UI Then Return outParams
         Select Case methodName
             Case "EnableStatic"
                 SetList("IPAddress", inParams("IPAddress"))
@@ -59,9 +62,25 @@ Public Class ManagementObject
                 Throw New NotSupportedException(methodName)
         End Select
         adapter.Document.Save(ManagementClass.StoreFile)
-        Dim outParams As New ManagementBaseObject()
-        outParams("ReturnValue") = 0UI
         Return outParams
+    End Function
+
+    ''' <summary>
+    ''' WMI's code for an entry that is not a dotted IPv4 address: 70 invalid IP address, 66 invalid subnet mask,
+    ''' 71 invalid gateway. 0 when every entry given is empty or such an address; only then is anything changed.
+    ''' </summary>
+    Private Shared Function ReturnValue(ByVal inParams As ManagementBaseObject) As UInteger
+        If inParams Is Nothing Then Return 0UI
+        For Each check In {Tuple.Create("IPAddress", 70UI), Tuple.Create("SubnetMask", 66UI), Tuple.Create("DefaultIPGateway", 71UI), Tuple.Create("DNSServerSearchOrder", 70UI)}
+            Dim entries = TryCast(inParams(check.Item1), IEnumerable)
+            If entries IsNot Nothing AndAlso Not entries.Cast(Of String)().All(AddressOf IsIPv4) Then Return check.Item2
+        Next
+        Return 0UI
+    End Function
+
+    Private Shared Function IsIPv4(ByVal entry As String) As Boolean
+        Dim address As Net.IPAddress = Nothing
+        Return entry = "" OrElse (Net.IPAddress.TryParse(entry, address) AndAlso entry.Split("."c).Length = 4)
     End Function
 
     Private Sub SetList(ByVal list As String, ByVal entries As IEnumerable)
