@@ -189,12 +189,12 @@ Public Class WMIHelper
     End Function
 
 
-    Public Shared Function GetNetConnectionID(ByVal NicCpation As String) As String
+    Public Shared Function GetNetConnectionID(ByVal NICCaption As String) As String
         Try
             Dim objMC As ManagementClass = New ManagementClass("Win32_NetworkAdapter")
             Dim objMOC As ManagementObjectCollection = objMC.GetInstances()
             For Each objMO As ManagementObject In objMOC
-                If Convert.ToString(objMO("Caption")) = NicCpation Then
+                If Convert.ToString(objMO("Caption")) = NICCaption Then
                     Return Convert.ToString(objMO("NetConnectionID"))
                 End If
             Next

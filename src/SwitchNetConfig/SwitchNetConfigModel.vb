@@ -276,14 +276,14 @@ Namespace SwitchNetConfig
         ''' <summary>
         ''' Returns an empty string when no adapter has this caption or the lookup fails.
         ''' </summary>
-        Public Shared Function GetNetConnectionID(ByVal NicCpation As String) As String
+        Public Shared Function GetNetConnectionID(ByVal NICCaption As String) As String
 
             Try
                 Dim mc As ManagementClass = New ManagementClass("Win32_NetworkAdapter")
                 Dim moc As ManagementObjectCollection = mc.GetInstances
                 For Each mo As ManagementObject In moc
                     Try
-                        If mo("Caption").Equals(NicCpation) Then
+                        If mo("Caption").Equals(NICCaption) Then
                             Return mo("NetconnectionID").ToString
                         End If
                     Catch ex As Exception
