@@ -89,18 +89,18 @@ Namespace SwitchNetConfig
                 For Each mo As ManagementObject In moc
                     Try
                         If (CBool(mo("IPEnabled")) AndAlso mo("Caption").Equals(nicName)) Then
-                            Dim newWINS As ManagementBaseObject
+                            Dim newDNS As ManagementBaseObject
                             Dim enableDHCP As ManagementBaseObject
-                            Dim setIP As ManagementBaseObject
-                            newWINS = mo.GetMethodParameters("SetDNSServerSearchOrder")
+                            Dim setDNS As ManagementBaseObject
+                            newDNS = mo.GetMethodParameters("SetDNSServerSearchOrder")
                             ' A Nothing search order clears any fixed DNS servers. EnableDHCP runs
                             ' first and the DNS call second; a failure code (above 1) from either
                             ' gives False, and so does no switched adapter.
-                            newWINS("DNSServerSearchOrder") = Nothing
+                            newDNS("DNSServerSearchOrder") = Nothing
                             enableDHCP = mo.InvokeMethod("EnableDHCP", Nothing, Nothing)
                             If CUInt(enableDHCP("ReturnValue")) > 1 Then Return False
-                            setIP = mo.InvokeMethod("SetDNSServerSearchOrder", newWINS, Nothing)
-                            If CUInt(setIP("ReturnValue")) > 1 Then Return False
+                            setDNS = mo.InvokeMethod("SetDNSServerSearchOrder", newDNS, Nothing)
+                            If CUInt(setDNS("ReturnValue")) > 1 Then Return False
                             switched = True
                         End If
                     Catch ex As Exception
@@ -120,7 +120,7 @@ Namespace SwitchNetConfig
                 For Each mo As ManagementObject In moc
                     Try
                         If CBool(mo.Item("IPEnabled")) AndAlso mo("Caption").Equals(nicName) Then
-                            Dim setSubnets As ManagementBaseObject
+                            Dim newDNS As ManagementBaseObject
                             Dim setGateWays As ManagementBaseObject
                             Dim setipaddress As ManagementBaseObject
                             Dim enableStatic As ManagementBaseObject
@@ -128,7 +128,7 @@ Namespace SwitchNetConfig
                             Dim setDNS As ManagementBaseObject
                             enableStatic = mo.GetMethodParameters("EnableStatic")
                             setGateWays = mo.GetMethodParameters("SetGateways")
-                            setSubnets = mo.GetMethodParameters("SetDNSServerSearchOrder")
+                            newDNS = mo.GetMethodParameters("SetDNSServerSearchOrder")
                             setGateWays("DefaultIPGateway") = New String() {Gateway}
                             setGateWays("GatewayCostMetric") = New Integer() {1}
                             ' Several addresses may be given comma-separated, but only one mask,
@@ -137,24 +137,24 @@ Namespace SwitchNetConfig
                             enableStatic("SubnetMask") = New String() {SubnetMask}
                             If DnsSearchOrder(0) = "" Then
                                 If DnsSearchOrder(1) <> "" Then
-                                    setSubnets("DNSServerSearchOrder") = DnsSearchOrder(1).Split(",")
+                                    newDNS("DNSServerSearchOrder") = DnsSearchOrder(1).Split(",")
                                 End If
                             ElseIf DnsSearchOrder(1) = "" Then
                                 If DnsSearchOrder(0) <> "" Then
-                                    setSubnets("DNSServerSearchOrder") = DnsSearchOrder(0).Split(",")
+                                    newDNS("DNSServerSearchOrder") = DnsSearchOrder(0).Split(",")
                                 End If
                             Else
-                                setSubnets("DNSServerSearchOrder") = DnsSearchOrder
+                                newDNS("DNSServerSearchOrder") = DnsSearchOrder
                             End If
                             ' The order is address and mask, then gateway, then DNS. A failure code
                             ' (above 1) or an exception at any step skips the remaining steps and
                             ' gives False; the steps before it stay applied.
-                            setDNS = mo.InvokeMethod("EnableStatic", enableStatic, Nothing)
-                            If CUInt(setDNS("ReturnValue")) > 1 Then Return False
+                            setipaddress = mo.InvokeMethod("EnableStatic", enableStatic, Nothing)
+                            If CUInt(setipaddress("ReturnValue")) > 1 Then Return False
                             setGateWay = mo.InvokeMethod("SetGateways", setGateWays, Nothing)
                             If CUInt(setGateWay("ReturnValue")) > 1 Then Return False
-                            setipaddress = mo.InvokeMethod("SetDNSServerSearchOrder", setSubnets, Nothing)
-                            If CUInt(setipaddress("ReturnValue")) > 1 Then Return False
+                            setDNS = mo.InvokeMethod("SetDNSServerSearchOrder", newDNS, Nothing)
+                            If CUInt(setDNS("ReturnValue")) > 1 Then Return False
                             Return True
                         End If
                     Catch ex As Exception
