@@ -197,10 +197,10 @@ Namespace SwitchNetConfig
         ''' <summary>
         ''' Convert a network connection's status code to text
         ''' </summary>
-        Private Shared Function Convert_NetconnectionStatus_To_Text(ByVal c As Int16) As String
+        Private Shared Function Convert_NetconnectionStatus_To_Text(ByVal StatusValue As Int16) As String
             Dim result As String = ""
             ' Only codes 0 to 12 have text. Any other code gives an empty string.
-            Select Case c
+            Select Case StatusValue
                 Case 0
                     result = ("未连接")
                 Case 1
